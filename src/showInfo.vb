@@ -1,0 +1,270 @@
+Imports System.Math
+Imports Autodesk.AutoCAD.Interop
+Imports Autodesk.AutoCAD.Interop.Common
+Public Class showInfo
+    Dim myCad As AcadApplication
+    Dim myDoc As AcadDocument
+    Dim m_hasRun As Boolean
+    Dim myXc As xcProperty.xcProperty
+    Dim m_path As String
+    Sub New(ByVal tkPath As String)
+        m_hasRun = False
+        Me.myXc = New xcProperty.xcProperty
+        Try
+            Me.m_path = tkPath
+            ' This attaches only to an already running instance with this ProgID. If that fails,
+            ' hasRun stays False and Run does nothing.
+            myCad = GetObject(, "AutoCAD.Application.18")
+            myDoc = myCad.ActiveDocument
+            m_hasRun = True
+        Catch
+            MsgBox("计算截面特性,请先运行Auto CAD!", MsgBoxStyle.Exclamation, "系统提示")
+            m_hasRun = False
+        End Try
+    End Sub
+    Public ReadOnly Property hasRun() As Boolean
+        Get
+            Return Me.m_hasRun
+        End Get
+    End Property
+    Public Sub Run()
+        If Not Me.m_hasRun Then
+            Exit Sub
+        End If
+        Dim en As Object
+        Dim mont_grav As Double
+        Dim cent_grav As Double
+        Dim ObjBjz As Object = Nothing
+        Dim ent As AcadEntity = Nothing
+        Dim pentset As AcadSelectionSet
+        MsgBox("请切换至CAD环境选择要计算的截面!", MsgBoxStyle.Information, "系统提示")
+Lb0:
+        Try
+            myDoc.Utility.GetEntity(ent, ObjBjz, "请选择要计算的面域")
+        Catch ex As Exception
+            Exit Sub
+        End Try
+        ' The prompt repeats until a region is picked. Cancelling raises an exception, which ends
+        ' Run.
+        If ent.ObjectName <> "AcDbRegion" Then GoTo Lb0
+
+        Dim bjz As AcadRegion = ent
+        Dim movCenter(0 To 2) As Double
+        Dim movwin(0 To 2) As Double
+        Dim ptmin, ptmax As Object
+        ptmin = Nothing
+        ptmax = Nothing
+        Dim plist(0 To 7) As Double
+        Dim spts1(0 To 0) As AcadLWPolyline
+        Dim ff As Object
+        Dim xmin, ymin, xmax, ymax As Double
+        Dim ff1 As AcadRegion
+        Dim xarea, xyc, yarea, yxc As Double
+        Dim xrea, xc As Double
+        Dim yrea, yc As Double
+
+        Try
+            movCenter(0) = bjz.Centroid(0)
+            movCenter(1) = bjz.Centroid(1)
+            movCenter(2) = 0
+            movwin(0) = 0
+            movwin(1) = 0
+            movwin(2) = 0
+            ' Moving the centroid to the origin makes the bounding box hold distances from the
+            ' centroid, and lets each cutter below split along an axis through the centroid.
+            bjz.Move(movCenter, movwin)
+            bjz.GetBoundingBox(ptmin, ptmax)
+
+            ' When the first principal direction points along Y, the moments are swapped so that
+            ' mont_grav always feeds Ix and cent_grav feeds Iy.
+            If Round(Abs(bjz.PrincipalDirections(1)), 0) = 1 Then
+                mont_grav = bjz.PrincipalMoments(1)
+                cent_grav = bjz.PrincipalMoments(0)
+            Else
+                mont_grav = bjz.PrincipalMoments(0)
+                cent_grav = bjz.PrincipalMoments(1)
+            End If
+            ' These are extreme-fibre distances from the centroid. For a box from (-30,-50) to
+            ' (30,70), xmin=70 and xmax=50.
+            ymin = Abs(ptmax(0))
+            ymax = Abs(ptmin(0))
+            xmin = Abs(ptmax(1))
+            xmax = Abs(ptmin(1))
+
+            ' This rectangle covers everything below y=0, with a 10-unit margin so no sliver
+            ' survives. Subtracting it from a copy leaves the part above the x-axis.
+            plist(0) = ptmin(0) - 10
+            plist(1) = 0
+            plist(2) = ptmax(0) + 10
+            plist(3) = 0
+            plist(4) = ptmax(0) + 10
+            plist(5) = ptmin(1) - 10
+            plist(6) = ptmin(0) - 10
+            plist(7) = ptmin(1) - 10
+            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            spts1(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(spts1)
+            spts1(0).Delete()
+
+            ' This takes the newest model-space entity as the new cutter region, so nothing may be
+            ' added between AddRegion and this line.
+            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            ff1 = bjz.Copy()
+            ff1.Boolean(AcBooleanType.acSubtraction, ff)
+            ' This re-reads the newest entity as the subtraction result before its area and
+            ' centroid are taken.
+            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            xarea = ff1.Area
+            yxc = Abs(ff1.Centroid(1))
+            ff1.Delete()
+
+            ' This cutter covers everything above y=0, which leaves the lower part.
+            plist(0) = ptmin(0) - 10
+            plist(1) = 0
+            plist(2) = ptmax(0) + 10
+            plist(3) = 0
+            plist(4) = ptmax(0) + 10
+            plist(5) = ptmax(1) + 10
+            plist(6) = ptmin(0) - 10
+            plist(7) = ptmax(1) + 10
+            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            spts1(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(spts1)
+            spts1(0).Delete()
+
+            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            ff1 = bjz.Copy()
+            ff1.Boolean(AcBooleanType.acSubtraction, ff)
+            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            yarea = ff1.Area
+            xyc = Abs(ff1.Centroid(1))
+            ff1.Delete()
+
+            ' This cutter covers everything right of x=0, which leaves the left part.
+            plist(0) = 0
+            plist(1) = ptmin(1) - 10
+            plist(2) = ptmax(0) + 10
+            plist(3) = ptmin(1) - 10
+            plist(4) = ptmax(0) + 10
+            plist(5) = ptmax(1) + 10
+            plist(6) = 0
+            plist(7) = ptmax(1) + 10
+            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            spts1(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(spts1)
+            spts1(0).Delete()
+
+            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            ff1 = bjz.Copy()
+            ff1.Boolean(AcBooleanType.acSubtraction, ff)
+            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            xrea = ff1.Area
+            xc = Abs(ff1.Centroid(0))
+            ff1.Delete()
+
+            ' This cutter covers everything left of x=0, which leaves the right part.
+            plist(0) = 0
+            plist(1) = ptmin(1) - 10
+            plist(2) = ptmin(0) - 10
+            plist(3) = ptmin(1) - 10
+            plist(4) = ptmin(0) - 10
+            plist(5) = ptmax(1) + 10
+            plist(6) = 0
+            plist(7) = ptmax(1) + 10
+            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            spts1(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(spts1)
+            spts1(0).Delete()
+
+            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            ff1 = bjz.Copy()
+            ff1.Boolean(AcBooleanType.acSubtraction, ff)
+            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            yrea = ff1.Area
+            yc = Abs(ff1.Centroid(0))
+            ff1.Delete()
+
+            ' This undoes the earlier move. It must come before the bounding box is read again,
+            ' because the zoom window and selection use the drawing's real coordinates.
+            bjz.Move(movwin, movCenter)
+            bjz.GetBoundingBox(ptmin, ptmax)
+            ' The set name must be unique in the document. If a previous run left "mysel" behind,
+            ' it is deleted and added again.
+            Try
+                pentset = myDoc.SelectionSets.Add("mysel")
+            Catch
+                myDoc.SelectionSets.Item("mysel").Delete()
+                pentset = myDoc.SelectionSets.Add("mysel")
+            End Try
+            Dim zoomwin1(0 To 2) As Double
+            Dim zoomwin2(0 To 2) As Double
+
+            Dim dposition As Double
+
+            ' This horizontal padding gives the window a width of 1.37037 times the padded height.
+            ' For height 100 and width 60: (120*1.37037-60)/2 = 52.22 per side.
+            dposition = Round(((ptmax(1) - ptmin(1) + 20) * 1.3703703703703705 - (ptmax(0) - ptmin(0))) / 2, 2)
+
+            zoomwin1(0) = ptmin(0) - dposition
+            zoomwin1(1) = ptmin(1) - 10
+            zoomwin1(2) = ptmin(2)
+            zoomwin2(0) = ptmax(0) + dposition
+            zoomwin2(1) = ptmax(1) + 10
+            zoomwin2(2) = ptmax(2)
+            myCad.ZoomWindow(zoomwin1, zoomwin2)
+
+            pentset.Select(AcSelect.acSelectionSetWindow, zoomwin1, zoomwin2)
+            myDoc.Export(Me.m_path & "\xc", "wmf", pentset)
+            Dim myiiii As System.Drawing.Imaging.Metafile = System.Drawing.Image.FromFile(Me.m_path & "\xc.wmf")
+            Dim objFs As New System.IO.FileStream(Me.m_path & "\xc.wmf", System.IO.FileMode.Open)
+            Dim objReader As New System.IO.BinaryReader(objFs)
+            ' Only these bytes are kept, and the exported file is removed afterwards.
+            Dim bytXc() As Byte = objReader.ReadBytes(objFs.Length)
+            objReader.Close()
+            objFs.Close()
+            objFs = Nothing
+            If System.IO.File.Exists((Me.m_path & "\xc.wmf")) Then
+                System.IO.File.Delete((Me.m_path & "\xc.wmf"))
+            End If
+            With Me.myXc
+                ' Dividing by 10000 and 1000 turns mm^4 into cm^4 and mm^3 into cm^3 when the
+                ' drawing is in millimetres.
+                .Ix = Round(mont_grav / 10000, 3)   '惯性矩
+                .Iy = Round(cent_grav / 10000, 3)   '惯性矩
+                .Wx1 = Round(mont_grav / xmin / 1000, 3)
+                .Wx2 = Round(mont_grav / xmax / 1000, 3)
+                .Wy1 = Round(cent_grav / ymin / 1000, 3)
+                .Wy2 = Round(cent_grav / ymax / 1000, 3)
+                .Sx1 = Round(xarea * yxc / 1000, 3)
+                .Sx2 = Round(xarea * yxc / 1000, 3)
+                .Sy1 = Round(xrea * xc / 1000, 3)
+                .Sy2 = Round(yrea * yc / 1000, 3)
+                .Area = Round(bjz.Area, 3)
+                .xcImage = bytXc.Clone
+            End With
+            myDoc.Utility.Prompt(vbNewLine & "计算完毕,请切换到主界面进行型材管理!")
+            myCad.WindowState = AcWindowState.acMin
+            Exit Sub
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "系统提示")
+
+        End Try
+    End Sub
+    Public ReadOnly Property acXc() As xcProperty.xcProperty
+        Get
+            Return myXc
+        End Get
+    End Property
+
+    Public Sub showXcInfo()
+        ' Area stays zero unless Run completed, so nothing is shown then.
+        If myXc.Area <= 0 Then
+            Exit Sub
+        End If
+        With New info
+            .xcPath = Me.m_path
+            .acXc = Me.myXc
+            .ShowDialog()
+        End With
+    End Sub
+End Class
