@@ -10,7 +10,7 @@ Public Class info
         If Directory.Exists(xcPath) = True Then
             Dim aDir() As String = Directory.GetDirectories(xcPath)
             For Each xcdir As String In aDir
-                Dim sWork() As String = xcdir.Split("\"c)
+                Dim sWork() As String = xcdir.Split(Path.DirectorySeparatorChar)
                 xcXL.Items.Add(sWork(sWork.Length - 1))
             Next
         Else
@@ -29,7 +29,7 @@ Public Class info
         xcWri.Close()
         xcDwg.Close()
         xcDwg = Nothing
-        xcImage.Image = Image.FromFile(xcPath + "\temp.wmf")
+        xcImage.Image = Image.FromFile(Path.Combine(xcPath, "temp.wmf"))
         If File.Exists(xcPath + "\temp.wmf") = True Then File.Delete(xcPath + "\temp.wmf")
 
     End Sub
