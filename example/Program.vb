@@ -11,6 +11,6 @@ Module Program
         End If
         Dim layers As New sectionR18.layerSelect
         layers.myCad = GetObject(, "AutoCAD.Application.18")
-        Console.WriteLine(layers.ShowDialog())
+        Console.WriteLine(layers.ShowDialog().ToString())
     End Sub
 End Module

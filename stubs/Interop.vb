@@ -31,8 +31,8 @@ Namespace Autodesk.AutoCAD.Interop
             ActiveDocument = New AcadDocument(drawing)
         End Sub
 
-        ' There is no screen to zoom.
         Public Sub ZoomWindow(ByVal LowerLeft As Object, ByVal UpperRight As Object)
+            ActiveDocument.View = New Double() {LowerLeft(0), LowerLeft(1), UpperRight(0), UpperRight(1)}
         End Sub
     End Class
 
@@ -64,17 +64,23 @@ Namespace Autodesk.AutoCAD.Interop
                 Function(p) p.Split(","c).Select(Function(v) Double.Parse(v, CultureInfo.InvariantCulture)).ToArray()).ToList()
         End Function
 
+        ' The window of the last ZoomWindow, {xmin, ymin, xmax, ymax}, which frames an export.
+        Friend View() As Double
+
         ''' <summary>
-        ''' Writes FileName.wmf: a placeable Windows metafile of the outlines of the set's entities.
+        ''' Writes FileName.wmf: a placeable Windows metafile of the outlines of the set's entities,
+        ''' framed by the zoomed window, or else by the entities.
         ''' </summary>
         Public Sub Export(ByVal FileName As String, ByVal Extension As String, ByVal SelectionSet As AcadSelectionSet)
-            Dim boxes = SelectionSet.Entities.Select(Function(en) en.Bounds()).ToList()
-            Dim left As Double = boxes.Min(Function(b) b(0)), top As Double = boxes.Max(Function(b) b(3))
-            Dim scale As Double = 1000 / Math.Max(boxes.Max(Function(b) b(2)) - left, top - boxes.Min(Function(b) b(1)))
-            Dim width As Integer = Math.Ceiling((boxes.Max(Function(b) b(2)) - left) * scale)
-            Dim height As Integer = Math.Ceiling((top - boxes.Min(Function(b) b(1))) * scale)
-            ' Records as 16-bit words: window origin and extent, a polyline an outline, end of file.
-            Dim records As New List(Of Integer) From {5, 0, &H20B, 0, 0, 5, 0, &H20C, height, width}
+            Dim frame() As Double = If(View, SelectionSet.Entities.Select(Function(en) en.Bounds()).Aggregate(
+                Function(a, b) New Double() {Math.Min(a(0), b(0)), Math.Min(a(1), b(1)), Math.Max(a(2), b(2)), Math.Max(a(3), b(3))}))
+            Dim left As Double = frame(0), top As Double = frame(3)
+            Dim scale As Double = 1000 / Math.Max(frame(2) - left, top - frame(1))
+            Dim width As Integer = Math.Ceiling((frame(2) - left) * scale)
+            Dim height As Integer = Math.Ceiling((top - frame(1)) * scale)
+            ' Records as 16-bit words: a scalable map mode, window origin and extent, a polyline an
+            ' outline, end of file.
+            Dim records As New List(Of Integer) From {4, 0, &H103, 8, 5, 0, &H20B, 0, 0, 5, 0, &H20C, height, width}
             Dim largest As Integer = 5
             For Each outline In SelectionSet.Entities.SelectMany(Function(en) en.Loops)
                 Dim pts = If(outline.Count > 2, outline.Concat({outline(0)}).ToList(), outline)

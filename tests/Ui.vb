@@ -22,18 +22,22 @@ Module Ui
                     Sub()
                         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible)
                         If top Is Nothing OrElse done >= steps.Length Then Return
-                        Try
-                            Dim act As Action = steps(done)(top)
-                            If act Is Nothing Then Return
-                            done += 1
-                            act()
-                        Catch ex As Exception
-                            failure = ex
-                            done = steps.Length
-                            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                f.Close()
-                            Next
-                        End Try
+                        Dim act As Action = steps(done)(top)
+                        If act Is Nothing Then Return
+                        done += 1
+                        ' Acting after the tick lets the timer tick again inside a dialog it opens.
+                        top.BeginInvoke(New MethodInvoker(
+                            Sub()
+                                Try
+                                    act()
+                                Catch ex As Exception
+                                    failure = ex
+                                    done = steps.Length
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                        f.Close()
+                                    Next
+                                End Try
+                            End Sub))
                     End Sub
                 timer.Start()
                 Try
@@ -46,7 +50,7 @@ Module Ui
         worker.SetApartmentState(ApartmentState.STA)
         worker.Start()
         Assert.True(worker.Join(TimeSpan.FromSeconds(30)), "timed out with a dialog open")
-        Assert.Null(failure)
+        Assert.True(failure Is Nothing, failure?.ToString())
         Assert.Equal(steps.Length, done)
         Return messages
     End Function
