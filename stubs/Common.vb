@@ -36,7 +36,7 @@ Namespace Autodesk.AutoCAD.Interop.Common
         End Function
 
         Public Sub Delete()
-            Owner.Entities.Remove(Me)
+            Owner.Items.Remove(Me)
         End Sub
     End Class
 

@@ -56,7 +56,7 @@ Namespace Autodesk.AutoCAD.Interop
                 End Select
             Next
             SelectionSets = New AcadSelectionSets(ModelSpace)
-            Utility = New AcadUtility(ModelSpace.Entities)
+            Utility = New AcadUtility(ModelSpace.Items)
         End Sub
 
         Private Shared Function Points(ByVal text As String) As List(Of Double())
@@ -106,8 +106,11 @@ Namespace Autodesk.AutoCAD.Interop
         Public Property Name As String
     End Class
 
-    Public Class AcadLayers
-        Friend ReadOnly Items As New List(Of AcadLayer)
+    ''' <summary>
+    ''' Layers and model space: a count, and items by index from 0.
+    ''' </summary>
+    Public Class AcadCollection(Of T)
+        Friend ReadOnly Items As New List(Of T)
 
         Public ReadOnly Property Count As Integer
             Get
@@ -115,27 +118,21 @@ Namespace Autodesk.AutoCAD.Interop
             End Get
         End Property
 
-        Public Function Item(ByVal Index As Object) As AcadLayer
+        Public Function Item(ByVal Index As Object) As T
             Return Items(Index)
         End Function
     End Class
 
+    Public Class AcadLayers
+        Inherits AcadCollection(Of AcadLayer)
+    End Class
+
     Public Class AcadModelSpace
-        Friend ReadOnly Entities As New List(Of AcadEntity)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Entities.Count
-            End Get
-        End Property
-
-        Public Function Item(ByVal Index As Object) As AcadEntity
-            Return Entities(Index)
-        End Function
+        Inherits AcadCollection(Of AcadEntity)
 
         Friend Function Append(Of T As AcadEntity)(ByVal entity As T) As T
             entity.Owner = Me
-            Entities.Add(entity)
+            Items.Add(entity)
             Return entity
         End Function
 
@@ -209,7 +206,7 @@ Namespace Autodesk.AutoCAD.Interop
         ''' Takes the entities lying inside the window from Point1 to Point2.
         ''' </summary>
         Public Sub [Select](ByVal Mode As AcSelect, Optional ByVal Point1 As Object = Nothing, Optional ByVal Point2 As Object = Nothing)
-            Entities.AddRange(space.Entities.Where(Function(en)
+            Entities.AddRange(space.Items.Where(Function(en)
                                                        Dim b() As Double = en.Bounds()
                                                        Return b(0) >= Math.Min(Point1(0), Point2(0)) AndAlso b(2) <= Math.Max(Point1(0), Point2(0)) AndAlso
                                                            b(1) >= Math.Min(Point1(1), Point2(1)) AndAlso b(3) <= Math.Max(Point1(1), Point2(1))
