@@ -169,9 +169,10 @@ Namespace Autodesk.AutoCAD.Interop.Common
             Dim kept As New List(Of Double())
             For i As Integer = 0 To l.Count - 1
                 Dim p() As Double = l(i), q() As Double = l((i + 1) Mod l.Count)
-                If side(p) >= 0 Then kept.Add(p)
-                If (side(p) >= 0) <> (side(q) >= 0) Then
-                    Dim t As Double = side(p) / (side(p) - side(q))
+                Dim sp As Double = side(p), sq As Double = side(q)
+                If sp >= 0 Then kept.Add(p)
+                If (sp >= 0) <> (sq >= 0) Then
+                    Dim t As Double = sp / (sp - sq)
                     kept.Add({p(0) + t * (q(0) - p(0)), p(1) + t * (q(1) - p(1))})
                 End If
             Next

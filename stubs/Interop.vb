@@ -69,15 +69,13 @@ Namespace Autodesk.AutoCAD.Interop
 
         ''' <summary>
         ''' Writes FileName.wmf: a placeable Windows metafile of the outlines of the set's entities,
-        ''' framed by the zoomed window, or else by the entities.
+        ''' framed by the zoomed window, as Run zooms before it exports.
         ''' </summary>
         Public Sub Export(ByVal FileName As String, ByVal Extension As String, ByVal SelectionSet As AcadSelectionSet)
-            Dim frame() As Double = If(View, SelectionSet.Entities.Select(Function(en) en.Bounds()).Aggregate(
-                Function(a, b) New Double() {Math.Min(a(0), b(0)), Math.Min(a(1), b(1)), Math.Max(a(2), b(2)), Math.Max(a(3), b(3))}))
-            Dim left As Double = frame(0), top As Double = frame(3)
-            Dim scale As Double = 1000 / Math.Max(frame(2) - left, top - frame(1))
-            Dim width As Integer = Math.Ceiling((frame(2) - left) * scale)
-            Dim height As Integer = Math.Ceiling((top - frame(1)) * scale)
+            Dim left As Double = View(0), top As Double = View(3)
+            Dim scale As Double = 1000 / Math.Max(View(2) - left, top - View(1))
+            Dim width As Integer = Math.Ceiling((View(2) - left) * scale)
+            Dim height As Integer = Math.Ceiling((top - View(1)) * scale)
             ' Records as 16-bit words: a scalable map mode, window origin and extent, a polyline an
             ' outline, end of file.
             Dim records As New List(Of Integer) From {4, 0, &H103, 8, 5, 0, &H20B, 0, 0, 5, 0, &H20C, height, width}
