@@ -21,15 +21,15 @@ Public Class info
         xcPro.SelectedObject = acXc
         xcPro.Refresh()
 
-        ' Image.FromFile needs a path, so the preview bytes go through temp.wmf in xcPath, which
-        ' overwrites any file of that name.
+        ' The preview bytes go through temp.wmf in xcPath, which overwrites any file of that name.
+        ' The image is read from memory, so it holds no lock on the file that is deleted next.
         Dim xcDwg As New FileStream(xcPath + "\temp.wmf", FileMode.Create, FileAccess.Write)
         Dim xcWri As New BinaryWriter(xcDwg)
         xcWri.Write(acXc.xcImage)
         xcWri.Close()
         xcDwg.Close()
         xcDwg = Nothing
-        xcImage.Image = Image.FromFile(Path.Combine(xcPath, "temp.wmf"))
+        xcImage.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(Path.Combine(xcPath, "temp.wmf"))))
         If File.Exists(xcPath + "\temp.wmf") = True Then File.Delete(xcPath + "\temp.wmf")
 
     End Sub

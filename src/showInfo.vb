@@ -216,6 +216,7 @@ Lb0:
             pentset.Select(AcSelect.acSelectionSetWindow, zoomwin1, zoomwin2)
             myDoc.Export(Me.m_path & "\xc", "wmf", pentset)
             Dim myiiii As System.Drawing.Imaging.Metafile = System.Drawing.Image.FromFile(System.IO.Path.Combine(Me.m_path, "xc.wmf"))
+            myiiii.Dispose()
             Dim objFs As New System.IO.FileStream(Me.m_path & "\xc.wmf", System.IO.FileMode.Open)
             Dim objReader As New System.IO.BinaryReader(objFs)
             ' Only these bytes are kept, and the exported file is removed afterwards.
