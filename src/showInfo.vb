@@ -32,64 +32,64 @@ Public Class showInfo
             Exit Sub
         End If
         Dim en As Object
-        Dim mont_grav As Double
-        Dim cent_grav As Double
-        Dim ObjBjz As Object = Nothing
+        Dim inertiaX As Double
+        Dim inertiaY As Double
+        Dim pickedPoint As Object = Nothing
         Dim ent As AcadEntity = Nothing
         Dim pentset As AcadSelectionSet
         MsgBox("请切换至CAD环境选择要计算的截面!", MsgBoxStyle.Information, "系统提示")
-Lb0:
+PickRegion:
         Try
-            myDoc.Utility.GetEntity(ent, ObjBjz, "请选择要计算的面域")
+            myDoc.Utility.GetEntity(ent, pickedPoint, "请选择要计算的面域")
         Catch ex As Exception
             Exit Sub
         End Try
         ' The prompt repeats until a region is picked. Cancelling raises an exception, which ends
         ' Run.
-        If ent.ObjectName <> "AcDbRegion" Then GoTo Lb0
+        If ent.ObjectName <> "AcDbRegion" Then GoTo PickRegion
 
-        Dim bjz As AcadRegion = ent
+        Dim region As AcadRegion = ent
         Dim movCenter(0 To 2) As Double
-        Dim movwin(0 To 2) As Double
+        Dim origin(0 To 2) As Double
         Dim ptmin, ptmax As Object
         ptmin = Nothing
         ptmax = Nothing
         Dim plist(0 To 7) As Double
-        Dim spts1(0 To 0) As AcadLWPolyline
-        Dim ff As Object
-        Dim xmin, ymin, xmax, ymax As Double
-        Dim ff1 As AcadRegion
-        Dim xarea, xyc, yarea, yxc As Double
-        Dim xrea, xc As Double
-        Dim yrea, yc As Double
+        Dim outline(0 To 0) As AcadLWPolyline
+        Dim cutter As Object
+        Dim topFibre, rightFibre, bottomFibre, leftFibre As Double
+        Dim part As AcadRegion
+        Dim areaAbove, yBelow, areaBelow, yAbove As Double
+        Dim areaLeft, xLeft As Double
+        Dim areaRight, xRight As Double
 
         Try
-            movCenter(0) = bjz.Centroid(0)
-            movCenter(1) = bjz.Centroid(1)
+            movCenter(0) = region.Centroid(0)
+            movCenter(1) = region.Centroid(1)
             movCenter(2) = 0
-            movwin(0) = 0
-            movwin(1) = 0
-            movwin(2) = 0
+            origin(0) = 0
+            origin(1) = 0
+            origin(2) = 0
             ' Moving the centroid to the origin makes the bounding box hold distances from the
             ' centroid, and lets each cutter below split along an axis through the centroid.
-            bjz.Move(movCenter, movwin)
-            bjz.GetBoundingBox(ptmin, ptmax)
+            region.Move(movCenter, origin)
+            region.GetBoundingBox(ptmin, ptmax)
 
             ' When the first principal direction points along Y, the moments are swapped so that
-            ' mont_grav always feeds Ix and cent_grav feeds Iy.
-            If Round(Abs(bjz.PrincipalDirections(1)), 0) = 1 Then
-                mont_grav = bjz.PrincipalMoments(1)
-                cent_grav = bjz.PrincipalMoments(0)
+            ' inertiaX always feeds Ix and inertiaY feeds Iy.
+            If Round(Abs(region.PrincipalDirections(1)), 0) = 1 Then
+                inertiaX = region.PrincipalMoments(1)
+                inertiaY = region.PrincipalMoments(0)
             Else
-                mont_grav = bjz.PrincipalMoments(0)
-                cent_grav = bjz.PrincipalMoments(1)
+                inertiaX = region.PrincipalMoments(0)
+                inertiaY = region.PrincipalMoments(1)
             End If
             ' These are extreme-fibre distances from the centroid. For a box from (-30,-50) to
-            ' (30,70), xmin=70 and xmax=50.
-            ymin = Abs(ptmax(0))
-            ymax = Abs(ptmin(0))
-            xmin = Abs(ptmax(1))
-            xmax = Abs(ptmin(1))
+            ' (30,70), topFibre=70 and bottomFibre=50.
+            rightFibre = Abs(ptmax(0))
+            leftFibre = Abs(ptmin(0))
+            topFibre = Abs(ptmax(1))
+            bottomFibre = Abs(ptmin(1))
 
             ' This rectangle covers everything below y=0, with a 10-unit margin so no sliver
             ' survives. Subtracting it from a copy leaves the part above the x-axis.
@@ -101,22 +101,22 @@ Lb0:
             plist(5) = ptmin(1) - 10
             plist(6) = ptmin(0) - 10
             plist(7) = ptmin(1) - 10
-            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
-            spts1(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(spts1)
-            spts1(0).Delete()
+            outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            outline(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(outline)
+            outline(0).Delete()
 
             ' This takes the newest model-space entity as the new cutter region, so nothing may be
             ' added between AddRegion and this line.
-            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            ff1 = bjz.Copy()
-            ff1.Boolean(AcBooleanType.acSubtraction, ff)
+            cutter = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            part = region.Copy()
+            part.Boolean(AcBooleanType.acSubtraction, cutter)
             ' This re-reads the newest entity as the subtraction result before its area and
             ' centroid are taken.
-            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            xarea = ff1.Area
-            yxc = Abs(ff1.Centroid(1))
-            ff1.Delete()
+            part = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            areaAbove = part.Area
+            yAbove = Abs(part.Centroid(1))
+            part.Delete()
 
             ' This cutter covers everything above y=0, which leaves the lower part.
             plist(0) = ptmin(0) - 10
@@ -127,18 +127,18 @@ Lb0:
             plist(5) = ptmax(1) + 10
             plist(6) = ptmin(0) - 10
             plist(7) = ptmax(1) + 10
-            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
-            spts1(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(spts1)
-            spts1(0).Delete()
+            outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            outline(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(outline)
+            outline(0).Delete()
 
-            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            ff1 = bjz.Copy()
-            ff1.Boolean(AcBooleanType.acSubtraction, ff)
-            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            yarea = ff1.Area
-            xyc = Abs(ff1.Centroid(1))
-            ff1.Delete()
+            cutter = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            part = region.Copy()
+            part.Boolean(AcBooleanType.acSubtraction, cutter)
+            part = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            areaBelow = part.Area
+            yBelow = Abs(part.Centroid(1))
+            part.Delete()
 
             ' This cutter covers everything right of x=0, which leaves the left part.
             plist(0) = 0
@@ -149,18 +149,18 @@ Lb0:
             plist(5) = ptmax(1) + 10
             plist(6) = 0
             plist(7) = ptmax(1) + 10
-            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
-            spts1(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(spts1)
-            spts1(0).Delete()
+            outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            outline(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(outline)
+            outline(0).Delete()
 
-            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            ff1 = bjz.Copy()
-            ff1.Boolean(AcBooleanType.acSubtraction, ff)
-            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            xrea = ff1.Area
-            xc = Abs(ff1.Centroid(0))
-            ff1.Delete()
+            cutter = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            part = region.Copy()
+            part.Boolean(AcBooleanType.acSubtraction, cutter)
+            part = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            areaLeft = part.Area
+            xLeft = Abs(part.Centroid(0))
+            part.Delete()
 
             ' This cutter covers everything left of x=0, which leaves the right part.
             plist(0) = 0
@@ -171,23 +171,23 @@ Lb0:
             plist(5) = ptmax(1) + 10
             plist(6) = 0
             plist(7) = ptmax(1) + 10
-            spts1(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
-            spts1(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(spts1)
-            spts1(0).Delete()
+            outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
+            outline(0).Closed = True
+            en = myDoc.ModelSpace.AddRegion(outline)
+            outline(0).Delete()
 
-            ff = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            ff1 = bjz.Copy()
-            ff1.Boolean(AcBooleanType.acSubtraction, ff)
-            ff1 = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
-            yrea = ff1.Area
-            yc = Abs(ff1.Centroid(0))
-            ff1.Delete()
+            cutter = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            part = region.Copy()
+            part.Boolean(AcBooleanType.acSubtraction, cutter)
+            part = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
+            areaRight = part.Area
+            xRight = Abs(part.Centroid(0))
+            part.Delete()
 
             ' This undoes the earlier move. It must come before the bounding box is read again,
             ' because the zoom window and selection use the drawing's real coordinates.
-            bjz.Move(movwin, movCenter)
-            bjz.GetBoundingBox(ptmin, ptmax)
+            region.Move(origin, movCenter)
+            region.GetBoundingBox(ptmin, ptmax)
             ' The set name must be unique in the document. If a previous run left "mysel" behind,
             ' it is deleted and added again.
             Try
@@ -215,8 +215,8 @@ Lb0:
 
             pentset.Select(AcSelect.acSelectionSetWindow, zoomwin1, zoomwin2)
             myDoc.Export(Me.m_path & "\xc", "wmf", pentset)
-            Dim myiiii As System.Drawing.Imaging.Metafile = System.Drawing.Image.FromFile(System.IO.Path.Combine(Me.m_path, "xc.wmf"))
-            myiiii.Dispose()
+            Dim xcMetafile As System.Drawing.Imaging.Metafile = System.Drawing.Image.FromFile(System.IO.Path.Combine(Me.m_path, "xc.wmf"))
+            xcMetafile.Dispose()
             Dim objFs As New System.IO.FileStream(Me.m_path & "\xc.wmf", System.IO.FileMode.Open)
             Dim objReader As New System.IO.BinaryReader(objFs)
             ' Only these bytes are kept, and the exported file is removed afterwards.
@@ -230,17 +230,17 @@ Lb0:
             With Me.myXc
                 ' Dividing by 10000 and 1000 turns mm^4 into cm^4 and mm^3 into cm^3 when the
                 ' drawing is in millimetres.
-                .Ix = Round(mont_grav / 10000, 3)   '惯性矩
-                .Iy = Round(cent_grav / 10000, 3)   '惯性矩
-                .Wx1 = Round(mont_grav / xmin / 1000, 3)
-                .Wx2 = Round(mont_grav / xmax / 1000, 3)
-                .Wy1 = Round(cent_grav / ymin / 1000, 3)
-                .Wy2 = Round(cent_grav / ymax / 1000, 3)
-                .Sx1 = Round(xarea * yxc / 1000, 3)
-                .Sx2 = Round(xarea * yxc / 1000, 3)
-                .Sy1 = Round(xrea * xc / 1000, 3)
-                .Sy2 = Round(yrea * yc / 1000, 3)
-                .Area = Round(bjz.Area, 3)
+                .Ix = Round(inertiaX / 10000, 3)   '惯性矩
+                .Iy = Round(inertiaY / 10000, 3)   '惯性矩
+                .Wx1 = Round(inertiaX / topFibre / 1000, 3)
+                .Wx2 = Round(inertiaX / bottomFibre / 1000, 3)
+                .Wy1 = Round(inertiaY / rightFibre / 1000, 3)
+                .Wy2 = Round(inertiaY / leftFibre / 1000, 3)
+                .Sx1 = Round(areaAbove * yAbove / 1000, 3)
+                .Sx2 = Round(areaAbove * yAbove / 1000, 3)
+                .Sy1 = Round(areaLeft * xLeft / 1000, 3)
+                .Sy2 = Round(areaRight * xRight / 1000, 3)
+                .Area = Round(region.Area, 3)
                 .xcImage = bytXc.Clone
             End With
             myDoc.Utility.Prompt(vbNewLine & "计算完毕,请切换到主界面进行型材管理!")
