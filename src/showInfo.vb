@@ -31,7 +31,6 @@ Public Class showInfo
         If Not Me.m_hasRun Then
             Exit Sub
         End If
-        Dim en As Object
         Dim inertiaX As Double
         Dim inertiaY As Double
         Dim pickedPoint As Object = Nothing
@@ -103,7 +102,7 @@ PickRegion:
             plist(7) = ptmin(1) - 10
             outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
             outline(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(outline)
+            myDoc.ModelSpace.AddRegion(outline)
             outline(0).Delete()
 
             ' This takes the newest model-space entity as the new cutter region, so nothing may be
@@ -129,7 +128,7 @@ PickRegion:
             plist(7) = ptmax(1) + 10
             outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
             outline(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(outline)
+            myDoc.ModelSpace.AddRegion(outline)
             outline(0).Delete()
 
             cutter = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
@@ -151,7 +150,7 @@ PickRegion:
             plist(7) = ptmax(1) + 10
             outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
             outline(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(outline)
+            myDoc.ModelSpace.AddRegion(outline)
             outline(0).Delete()
 
             cutter = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
@@ -173,7 +172,7 @@ PickRegion:
             plist(7) = ptmax(1) + 10
             outline(0) = myDoc.ModelSpace.AddLightWeightPolyline(plist)
             outline(0).Closed = True
-            en = myDoc.ModelSpace.AddRegion(outline)
+            myDoc.ModelSpace.AddRegion(outline)
             outline(0).Delete()
 
             cutter = myDoc.ModelSpace.Item(myDoc.ModelSpace.Count - 1)
@@ -224,8 +223,8 @@ PickRegion:
             objReader.Close()
             objFs.Close()
             objFs = Nothing
-            If System.IO.File.Exists((Me.m_path & "\xc.wmf")) Then
-                System.IO.File.Delete((Me.m_path & "\xc.wmf"))
+            If System.IO.File.Exists(Me.m_path & "\xc.wmf") Then
+                System.IO.File.Delete(Me.m_path & "\xc.wmf")
             End If
             With Me.myXc
                 ' Dividing by 10000 and 1000 turns mm^4 into cm^4 and mm^3 into cm^3 when the
@@ -241,7 +240,7 @@ PickRegion:
                 .Sy1 = Round(areaLeft * xLeft / 1000, 3)
                 .Sy2 = Round(areaRight * xRight / 1000, 3)
                 .Area = Round(region.Area, 3)
-                .xcImage = bytXc.Clone
+                .xcImage = bytXc
             End With
             myDoc.Utility.Prompt(vbNewLine & "计算完毕,请切换到主界面进行型材管理!")
             myCad.WindowState = AcWindowState.acMin
