@@ -29,7 +29,7 @@ Partial Class info
         Me.GroupBox3 = New System.Windows.Forms.GroupBox
         Me.xcPro = New System.Windows.Forms.PropertyGrid
         Me.coClose = New System.Windows.Forms.Button
-        Me.coExWord = New System.Windows.Forms.Button
+        Me.coSave = New System.Windows.Forms.Button
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
         CType(Me.xcImage, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -133,14 +133,14 @@ Partial Class info
         Me.coClose.Text = "关 闭"
         Me.coClose.UseVisualStyleBackColor = True
         '
-        'coExWord
+        'coSave
         '
-        Me.coExWord.Location = New System.Drawing.Point(533, 257)
-        Me.coExWord.Name = "coExWord"
-        Me.coExWord.Size = New System.Drawing.Size(64, 25)
-        Me.coExWord.TabIndex = 8
-        Me.coExWord.Text = "保 存"
-        Me.coExWord.UseVisualStyleBackColor = True
+        Me.coSave.Location = New System.Drawing.Point(533, 257)
+        Me.coSave.Name = "coSave"
+        Me.coSave.Size = New System.Drawing.Size(64, 25)
+        Me.coSave.TabIndex = 8
+        Me.coSave.Text = "保 存"
+        Me.coSave.UseVisualStyleBackColor = True
         '
         'info
         '
@@ -148,7 +148,7 @@ Partial Class info
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(618, 338)
         Me.Controls.Add(Me.coClose)
-        Me.Controls.Add(Me.coExWord)
+        Me.Controls.Add(Me.coSave)
         Me.Controls.Add(Me.GroupBox3)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox1)
@@ -177,5 +177,5 @@ Partial Class info
     Friend WithEvents xcImage As System.Windows.Forms.PictureBox
     Friend WithEvents xcPro As System.Windows.Forms.PropertyGrid
     Friend WithEvents coClose As System.Windows.Forms.Button
-    Friend WithEvents coExWord As System.Windows.Forms.Button
+    Friend WithEvents coSave As System.Windows.Forms.Button
 End Class

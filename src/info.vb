@@ -1,5 +1,4 @@
 Imports System.IO
-Imports cro = System.Runtime.InteropServices
 
 Public Class info
     Public xcPath As String
@@ -38,8 +37,8 @@ Public Class info
         ' The series box is editable. A typed series with no folder keeps the previous name list.
         If Directory.Exists(xcPath + "\" + xcXL.Text) = True Then
             xcName.Items.Clear()
-            Dim aDir() As String = Directory.GetFiles(xcPath + "\" + xcXL.Text, "*.sec")
-            For Each xcFile As String In aDir
+            Dim aFile() As String = Directory.GetFiles(xcPath + "\" + xcXL.Text, "*.sec")
+            For Each xcFile As String In aFile
                 xcName.Items.Add(Path.GetFileNameWithoutExtension(xcFile))
             Next
         End If
@@ -49,22 +48,22 @@ Public Class info
         Me.Close()
     End Sub
 
-    Private Sub coExWord_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles coExWord.Click
+    Private Sub coSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles coSave.Click
         If xcXL.Text = "" OrElse xcName.Text = "" Then
             MsgBox("参数填写不完整!", MsgBoxStyle.Exclamation, "系统提示")
         Else
             ' A newly typed series gets its folder created here.
             If Directory.Exists(xcPath + "\" + xcXL.Text) = False Then Directory.CreateDirectory(xcPath + "\" + xcXL.Text)
-            Dim acXcDir As String = xcPath + "\" + xcXL.Text + "\" + xcName.Text + ".sec"
+            Dim acXcFile As String = xcPath + "\" + xcXL.Text + "\" + xcName.Text + ".sec"
             ' Answering No leaves the existing file and saves nothing.
-            If File.Exists(acXcDir) = True Then
+            If File.Exists(acXcFile) = True Then
                 If MsgBox("文件已存在,是否替换现有文件?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "系统提示") = MsgBoxResult.Yes Then
-                    File.Delete(acXcDir)
+                    File.Delete(acXcFile)
                 Else
                     Exit Sub
                 End If
             End If
-            acXc.SaveToFile(acXcDir)
+            acXc.SaveToFile(acXcFile)
         End If
     End Sub
 End Class

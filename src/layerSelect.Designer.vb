@@ -30,7 +30,7 @@ Partial Class layerSelect
         Me.ComboBox4 = New System.Windows.Forms.ComboBox
         Me.ComboBox5 = New System.Windows.Forms.ComboBox
         Me.btOk = New System.Windows.Forms.Button
-        Me.btCancle = New System.Windows.Forms.Button
+        Me.btCancel = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'Label1
@@ -127,21 +127,21 @@ Partial Class layerSelect
         Me.btOk.Text = "确 定"
         Me.btOk.UseVisualStyleBackColor = True
         '
-        'btCancle
+        'btCancel
         '
-        Me.btCancle.Location = New System.Drawing.Point(220, 148)
-        Me.btCancle.Name = "btCancle"
-        Me.btCancle.Size = New System.Drawing.Size(64, 25)
-        Me.btCancle.TabIndex = 11
-        Me.btCancle.Text = "取 消"
-        Me.btCancle.UseVisualStyleBackColor = True
+        Me.btCancel.Location = New System.Drawing.Point(220, 148)
+        Me.btCancel.Name = "btCancel"
+        Me.btCancel.Size = New System.Drawing.Size(64, 25)
+        Me.btCancel.TabIndex = 11
+        Me.btCancel.Text = "取 消"
+        Me.btCancel.UseVisualStyleBackColor = True
         '
         'layerSelect
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(310, 187)
-        Me.Controls.Add(Me.btCancle)
+        Me.Controls.Add(Me.btCancel)
         Me.Controls.Add(Me.btOk)
         Me.Controls.Add(Me.ComboBox5)
         Me.Controls.Add(Me.ComboBox4)
@@ -175,5 +175,5 @@ Partial Class layerSelect
     Friend WithEvents ComboBox4 As System.Windows.Forms.ComboBox
     Friend WithEvents ComboBox5 As System.Windows.Forms.ComboBox
     Friend WithEvents btOk As System.Windows.Forms.Button
-    Friend WithEvents btCancle As System.Windows.Forms.Button
+    Friend WithEvents btCancel As System.Windows.Forms.Button
 End Class

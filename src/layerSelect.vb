@@ -17,7 +17,7 @@ Public Class layerSelect
         Next
     End Sub
 
-    Private Sub btCancle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancle.Click
+    Private Sub btCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancel.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
