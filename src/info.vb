@@ -22,12 +22,12 @@ Public Class info
 
         ' The preview bytes go through temp.wmf in xcPath, which overwrites any file of that name.
         ' The image is read from memory, so it holds no lock on the file that is deleted next.
-        Dim xcDwg As New FileStream(xcPath + "\temp.wmf", FileMode.Create, FileAccess.Write)
-        Dim xcWri As New BinaryWriter(xcDwg)
+        Dim xcWmf As New FileStream(xcPath + "\temp.wmf", FileMode.Create, FileAccess.Write)
+        Dim xcWri As New BinaryWriter(xcWmf)
         xcWri.Write(acXc.xcImage)
         xcWri.Close()
-        xcDwg.Close()
-        xcDwg = Nothing
+        xcWmf.Close()
+        xcWmf = Nothing
         xcImage.Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(Path.Combine(xcPath, "temp.wmf"))))
         If File.Exists(xcPath + "\temp.wmf") = True Then File.Delete(xcPath + "\temp.wmf")
 
